@@ -79,7 +79,7 @@ Module modMain
             g_Commons = New clsCommons
             g_DB = New clsDB(g_Errorhandler, g_Config)
             g_Crypt = New clsCrypt
-            g_Crypt.CryptKey = "CRYPT_KEY_PLACEHOLDER"
+            g_Crypt.CryptKey = "<CRYPT_KEY>"
             g_Crypt.blnUseHexadecimal = True
             g_Crypt.blnUseEscape = False
             Dim arrArgs() As String = System.Environment.GetCommandLineArgs
