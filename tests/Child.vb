@@ -8,6 +8,22 @@ Imports System.Reflection
 Friend Module Child
     Public Const DbUser As String = "mom"
     Public Const DbPassword As String = "mompass"
+    Public Const DbName As String = "seltetec"
+    Public ReadOnly ErrorLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "seltetec_test_errors.txt")
+
+    ''' <summary>
+    ''' A new configuration file with the test account on the local server and the error log.
+    ''' </summary>
+    Public Function DbConfig(ByVal strFile As String) As GarriTro.clsConfig
+        If IO.File.Exists(strFile) Then IO.File.Delete(strFile)
+        Dim cfg As New GarriTro.clsConfig(strFile)
+        Dim crypt As New GarriTro.clsCrypt With {.CryptKey = "<CRYPT_KEY>", .blnUseHexadecimal = True, .blnUseEscape = False}
+        cfg.SetOption("DB/User", DbUser)
+        cfg.SetOption("DB/Database", DbName)
+        cfg.SetOption("DB/Passwort", crypt.Encrypt(DbPassword, True))
+        cfg.SetOption("Exception/FileName", ErrorLog)
+        Return cfg
+    End Function
 
     ''' <summary>
     ''' Runs a scenario in a child process and returns what it wrote to standard output.

@@ -11,13 +11,8 @@ Public Class MomTests
     ''' Writes a fresh SELTETEC.config beside the program, with the test account on the local server.
     ''' </summary>
     Friend Shared Function NewConfig(Optional ByVal strLanguage As String = "Englisch") As clsConfig
-        If IO.File.Exists(getConfigFile()) Then IO.File.Delete(getConfigFile())
-        Dim cfg As New clsConfig(getConfigFile())
-        Dim crypt As New clsCrypt With {.CryptKey = "<CRYPT_KEY>", .blnUseHexadecimal = True, .blnUseEscape = False}
+        Dim cfg As clsConfig = DbConfig(getConfigFile())
         cfg.SetOption("Settings/Language", strLanguage)
-        cfg.SetOption("DB/User", DbUser)
-        cfg.SetOption("DB/Passwort", crypt.Encrypt(DbPassword, True))
-        cfg.SetOption("Exception/FileName", IO.Path.Combine(IO.Path.GetTempPath(), "mom_errors.txt"))
         Return cfg
     End Function
 
@@ -96,6 +91,7 @@ Public Class MomTests
                                   Assert.Equal("root", Ui.Find(Of TextBox)(dlg, "tbBenutzer").Text)
                                   Ui.Find(Of TextBox)(dlg, "tbBenutzer").Text = DbUser
                                   Ui.Find(Of TextBox)(dlg, "tbPasswort").Text = DbPassword
+                                  Ui.Find(Of TextBox)(dlg, "tbDatenbank").Text = DbName
                                   Ui.Find(Of Button)(dlg, "btnOK").PerformClick()
                               End Sub)
                      g_fMain.mniDateiDatenbankverbindung.PerformClick()
@@ -251,12 +247,11 @@ Public Class MomTests
 
     <Fact>
     Public Sub ErrorIsReportedToTheLogShownInTheLanguageAndEndsTheProgram()
-        Dim strLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "mom_errors.txt")
-        If IO.File.Exists(strLog) Then IO.File.Delete(strLog)
+        If IO.File.Exists(ErrorLog) Then IO.File.Delete(ErrorLog)
         Dim strOut As String = Child.Run("MomTests.ReportAnError")
         Assert.Contains("An runtime error occured. " & vbCrLf & "Testfehler", strOut)
         Assert.DoesNotContain("scenario returned", strOut)
-        Dim strReport As String = IO.File.ReadAllText(strLog)
+        Dim strReport As String = IO.File.ReadAllText(ErrorLog)
         Assert.Contains("MOM.Version: 010000", strReport)
         Assert.Contains("Exception Type: System.InvalidOperationException", strReport)
         Assert.Contains("Message: Testfehler", strReport)

@@ -18,19 +18,20 @@ Public Class MySqlException
         End Get
     End Property
 
-    Public Sub New(ByVal inner As Driver.MySqlException)
+    Public Sub New(ByVal inner As Driver.MySqlException, ByVal intCode As Integer)
         MyBase.New(inner.Message, inner)
-        m_intCode = inner.Number
+        m_intCode = intCode
     End Sub
 
     ''' <summary>
-    ''' Runs a driver call and turns its errors into MySqlException.
+    ''' Runs a driver call and turns its errors into MySqlException. A session that the server
+    ''' closed during the call is reported as the MySQL client's 2013, lost connection to the server.
     ''' </summary>
-    Friend Shared Function Wrap(Of T)(ByVal driverCall As Func(Of T)) As T
+    Friend Shared Function Wrap(Of T)(ByVal driverCall As Func(Of T), Optional ByVal con As MySqlConnection = Nothing) As T
         Try
             Return driverCall()
         Catch ex As Driver.MySqlException
-            Throw New MySqlException(ex)
+            Throw New MySqlException(ex, If(ex.Number = 0 AndAlso con IsNot Nothing AndAlso con.State <> ConnectionState.Open, 2013, ex.Number))
         End Try
     End Function
 End Class
@@ -114,7 +115,7 @@ Public Class MySqlConnection
         Try
             Inner.Open()
         Catch ex As Driver.MySqlException
-            Throw New MySqlException(ex)
+            Throw New MySqlException(ex, ex.Number)
         End Try
     End Sub
 
@@ -164,9 +165,11 @@ Public Class MySqlCommand
     Public ReadOnly Parameters As New MySqlParameterCollection
 
     ''' <summary>
-    ''' The driver's command for the current text, parameters and connection.
+    ''' The driver's command for the current text, parameters and connection. A connection whose
+    ''' session the server closed is opened again first.
     ''' </summary>
     Friend Function ToDriver() As Driver.MySqlCommand
+        If Connection IsNot Nothing AndAlso Connection.Inner IsNot Nothing AndAlso Connection.State <> ConnectionState.Open Then Connection.Open()
         Dim cmd As New Driver.MySqlCommand(CommandText, If(Connection Is Nothing, Nothing, Connection.Inner))
         cmd.CommandType = CommandType
         cmd.CommandTimeout = CommandTimeout
@@ -177,15 +180,15 @@ Public Class MySqlCommand
     End Function
 
     Public Function ExecuteNonQuery() As Integer
-        Return MySqlException.Wrap(Function() ToDriver().ExecuteNonQuery())
+        Return MySqlException.Wrap(Function() ToDriver().ExecuteNonQuery(), Connection)
     End Function
 
     Public Function ExecuteScalar() As Object
-        Return MySqlException.Wrap(Function() ToDriver().ExecuteScalar())
+        Return MySqlException.Wrap(Function() ToDriver().ExecuteScalar(), Connection)
     End Function
 
     Public Function ExecuteReader() As MySqlDataReader
-        Return New MySqlDataReader(MySqlException.Wrap(Function() ToDriver().ExecuteReader()))
+        Return New MySqlDataReader(MySqlException.Wrap(Function() ToDriver().ExecuteReader(), Connection))
     End Function
 End Class
 
@@ -229,6 +232,6 @@ Public Class MySqlDataAdapter
     End Sub
 
     Public Function Fill(ByVal dt As DataTable) As Integer
-        Return MySqlException.Wrap(Function() New Driver.MySqlDataAdapter(SelectCommand.ToDriver()).Fill(dt))
+        Return MySqlException.Wrap(Function() New Driver.MySqlDataAdapter(SelectCommand.ToDriver()).Fill(dt), SelectCommand.Connection)
     End Function
 End Class
