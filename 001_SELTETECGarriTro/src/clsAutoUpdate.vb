@@ -57,7 +57,7 @@ Public Class clsAutoUpdate
             End If
             For i As Integer = 0 To dirs.GetUpperBound(0)
                 Dim sDir As String = dirs(i)
-                sDir = sDir.Substring(sDir.LastIndexOf("\") + 1)
+                sDir = IO.Path.GetFileName(sDir)
                 If Not VersionAktuell(sDir) Then
                     bDownloadFile = downloadFileLokal(dirs(i))
                 End If
@@ -98,7 +98,7 @@ Public Class clsAutoUpdate
             g_Errorhandler.ErrorHandler(ex)
         End Try
 
-        Return True
+        Return bDownloadFile
     End Function
 
     Public Sub runFile()

@@ -193,7 +193,7 @@ Public Class clsGridstyles
 
         Public Event SelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
 
-        Private Sub comboSelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub comboSelectionChangeCommitted(ByVal sender As Object, ByVal e As EventArgs) Handles ComboBox.SelectionChangeCommitted
             RaiseEvent SelectionChangeCommitted(sender, e)
         End Sub
 

@@ -417,7 +417,7 @@ Public MustInherit Class clsSynchroHelper
     Protected Sub rapiCreatePath(ByVal sPath As String)
         Try
             checkConnection()
-            m_rapi.CreateDeviceDirectory(Me.m_strPfadEntfernt)
+            m_rapi.CreateDeviceDirectory(sPath)
         Catch raex As RAPIException
             'path exists - do nothing
         Catch ex As Exception
