@@ -111,7 +111,7 @@ Public Class clsCrypt
     ''' <param name="s">String der kodiert werden soll</param>
     Public Function Escape(ByVal s As String) As String
         ' These unescaped characters should not be changed
-        Dim unescapedChars As String = ";*+-./0123456789" & _
+        Dim unescapedChars As String = ";*-./0123456789" & _
         "ABCDEFGHIJKLMNOPQRSTUVWXYZ_" & _
         "abcdefghijklmnopqrstuvwxyz"
         Dim sb As New Text.StringBuilder(s.Length)
@@ -125,7 +125,8 @@ Public Class clsCrypt
                 sReplaced = s.Replace(" ", "+")
                 For i = 0 To sReplaced.Length - 1
                     sChar = sReplaced.Chars(i)
-                    If unescapedChars.IndexOf(sChar) > -1 Then
+                    ' A "+" that stands for a space stays; a "+" of the text is escaped.
+                    If unescapedChars.IndexOf(sChar) > -1 Or s.Chars(i) = " " Then
                         sb.Append(sChar)
                     Else
                         'Convert this character to it's hexidecimal equivalent
@@ -212,11 +213,11 @@ Public Class clsCrypt
 
         Try
             strTemp = s
-            If blnUseHexadecimal Then
-                strTemp = Me.UnHexadecimal(strTemp)
-            End If
             If blnUseEscape Then
                 strTemp = Me.UnEscape(strTemp)
+            End If
+            If blnUseHexadecimal Then
+                strTemp = Me.UnHexadecimal(strTemp)
             End If
             Ls = Len(strTemp)
             Lk = Len(strKey)
