@@ -42,6 +42,7 @@ Public Class MomTests
                                   Assert.Equal(4, g_fMain.imlMain.Images.Count)
                                   Assert.Equal(16, Recorded().Columns.Count)
                                   Assert.Equal(SoftwareFX.ChartFX.Lite.DataType.Label, g_fMain.chrtMain.DataType(0))
+                                  Assert.Equal({"Timestamp", "Received (kB/s)", "Sent (kB/s)", "Queries/s"}, g_fMain.gridMain.TableStyles(0).GridColumnStyles.Cast(Of DataGridColumnStyle).Select(Function(c) c.HeaderText))
                                   g_fMain.Close()
                               End Sub)
                  End Sub)
