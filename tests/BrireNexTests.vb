@@ -219,10 +219,7 @@ Public Class BrireNexTests
     ''' </summary>
     Public Shared Sub RunBadStatement()
         Dim db As clsDB = NewDB()
-        Ui.Later(Sub()
-                     Console.WriteLine(Ui.MessageText())
-                     Ui.TopForm().Close()
-                 End Sub)
+        Ui.OnMessage(Sub(strText) Console.WriteLine(strText))
         db.mySQLExecuteScalar("SELEKT 1")
     End Sub
 

@@ -120,10 +120,7 @@ Public Class IntervallTests
         Dim dlg As frmSelectIntervall = ShowDialog(Rule("M0;X1;S1;", "2026-01-01", "2026-02-01"), True, Sub(d)
             For Each setup As Action In {Sub() d.tbIntervallBezeichnung.Text = "", Sub() d.dtpZeitEnde.Value = d.dtpZeitStart.Value}
                 setup()
-                Ui.Later(Sub()
-                             lstMessages.Add(Ui.MessageText())
-                             Ui.TopForm().Close()
-                         End Sub)
+                Ui.OnMessage(Sub(strText) lstMessages.Add(strText))
                 d.btnOK.PerformClick()
                 Assert.True(d.Visible)
                 d.tbIntervallBezeichnung.Text = "Regel"

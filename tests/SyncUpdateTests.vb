@@ -101,10 +101,7 @@ Public Class SyncUpdateTests
     ''' </summary>
     Public Shared Sub ConnectWithoutDevice()
         Environment.SetEnvironmentVariable("RAPI_DEVICE_DIR", IO.Path.Combine(s_strRoot, "kein_geraet"))
-        Ui.Later(Sub()
-                     Console.WriteLine(Ui.MessageText())
-                     Ui.TopForm().Close()
-                 End Sub)
+        Ui.OnMessage(Sub(strText) Console.WriteLine(strText))
         Call New clsSync(NewFolder("lokal_ohne")).Ablauf("")
     End Sub
 

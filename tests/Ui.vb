@@ -43,12 +43,21 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' The text of the message box opened last (Mono's message box window keeps it in msgbox_text).
+    ''' Waits for a message box, closes it and hands its text on (Mono's message box window keeps
+    ''' it in msgbox_text).
     ''' </summary>
-    Public Function MessageText() As String
-        Dim f As Form = TopForm()
-        Return CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-    End Function
+    Public Sub OnMessage(ByVal action As Action(Of String))
+        Later(Sub()
+                  Dim f As Form = TopForm()
+                  Dim field As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                  If field Is Nothing Then
+                      OnMessage(action)
+                  Else
+                      f.Close()
+                      action(CStr(field.GetValue(f)))
+                  End If
+              End Sub)
+    End Sub
 
     ''' <summary>
     ''' Clicks a toolbar button.

@@ -48,7 +48,6 @@ End Class
 ''' back without resetting it, so LAST_INSERT_ID and table locks survive a Close and Open.
 ''' </summary>
 Public Class MySqlConnection
-    Implements IDisposable
 
     Public Host As String = "localhost"
     Public Port As Integer = 3306
@@ -102,6 +101,7 @@ Public Class MySqlConnection
 
     Public Sub Open()
         If Inner Is Nothing Then
+            ' MySqlConnector accepts CharacterSet but always exchanges strings as utf8mb4.
             Dim csb As New Driver.MySqlConnectionStringBuilder With {
                 .Server = Host, .Port = CUInt(Port), .Database = Database, .UserID = UserId, .Password = Password,
                 .CharacterSet = If(Unicode, "utf8mb4", "latin1"), .UseCompression = Compress,
@@ -129,11 +129,6 @@ Public Class MySqlConnection
 
     Public Shared Sub ClearAllPools()
         Driver.MySqlConnection.ClearAllPools()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Close()
-        If m_ssh IsNot Nothing Then m_ssh.Dispose()
     End Sub
 End Class
 

@@ -18,9 +18,7 @@ End Class
 Public Class RAPI
 
     Public Enum RAPIFileTime
-        CreateTime
         LastAccessTime
-        LastWriteTime
     End Enum
 
     Private m_blnConnected As Boolean
@@ -96,14 +94,7 @@ Public Class RAPI
 
     Public Function GetDeviceFileTime(ByVal strDeviceFile As String, ByVal enmTime As RAPIFileTime) As DateTime
         If Not DeviceFileExists(strDeviceFile) Then Throw New RAPIException("Could not open remote file")
-        Select Case enmTime
-            Case RAPIFileTime.CreateTime
-                Return File.GetCreationTime(DevicePath(strDeviceFile))
-            Case RAPIFileTime.LastAccessTime
-                Return File.GetLastAccessTime(DevicePath(strDeviceFile))
-            Case Else
-                Return File.GetLastWriteTime(DevicePath(strDeviceFile))
-        End Select
+        Return File.GetLastAccessTime(DevicePath(strDeviceFile))
     End Function
 
     ''' <summary>
