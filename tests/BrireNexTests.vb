@@ -194,7 +194,7 @@ Public Class BrireNexTests
         cfg.SetOption("DB/UseSSH", 1)
         cfg.SetOption("DB/SSHServer", "localhost")
         cfg.SetOption("DB/SSHUser", "sshtest")
-        cfg.SetOption("DB/SSHPasswort", New clsCrypt With {.CryptKey = "<CRYPT_KEY>", .blnUseHexadecimal = True, .blnUseEscape = False}.Encrypt("sshpass", True))
+        cfg.SetOption("DB/SSHPasswort", DbEncrypt("sshpass"))
         Assert.Equal(DbName, db.mySQLExecuteScalar("SELECT DATABASE()"))
         Dim pgrep As Process = Process.Start("pgrep", "-u sshtest sshd")
         pgrep.WaitForExit()

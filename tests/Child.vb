@@ -12,15 +12,21 @@ Friend Module Child
     Public ReadOnly ErrorLog As String = IO.Path.Combine(IO.Path.GetTempPath(), "seltetec_test_errors.txt")
 
     ''' <summary>
+    ''' A password encrypted as clsDB reads it from the configuration.
+    ''' </summary>
+    Public Function DbEncrypt(ByVal strPassword As String) As String
+        Return New GarriTro.clsCrypt With {.CryptKey = "<CRYPT_KEY>", .blnUseHexadecimal = True, .blnUseEscape = False}.Encrypt(strPassword, True)
+    End Function
+
+    ''' <summary>
     ''' A new configuration file with the test account on the local server and the error log.
     ''' </summary>
     Public Function DbConfig(ByVal strFile As String) As GarriTro.clsConfig
         If IO.File.Exists(strFile) Then IO.File.Delete(strFile)
         Dim cfg As New GarriTro.clsConfig(strFile)
-        Dim crypt As New GarriTro.clsCrypt With {.CryptKey = "<CRYPT_KEY>", .blnUseHexadecimal = True, .blnUseEscape = False}
         cfg.SetOption("DB/User", DbUser)
         cfg.SetOption("DB/Database", DbName)
-        cfg.SetOption("DB/Passwort", crypt.Encrypt(DbPassword, True))
+        cfg.SetOption("DB/Passwort", DbEncrypt(DbPassword))
         cfg.SetOption("Exception/FileName", ErrorLog)
         Return cfg
     End Function
