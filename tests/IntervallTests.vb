@@ -17,15 +17,18 @@ Public Class IntervallTests
     <InlineData("M0;X1;S0;I3;", "2026-01-01", "2026-01-10", "2026-01-01 2026-01-04 2026-01-07 2026-01-10")>
     <InlineData("M0;X1;S1;", "2026-01-02", "2026-01-06", "2026-01-02 2026-01-05 2026-01-06")>
     <InlineData("M1;I2;T0;T4;", "2026-01-05", "2026-01-25", "2026-01-05 2026-01-09 2026-01-19 2026-01-23")>
-    <InlineData("M2;S0;T31;I1;", "2026-01-15", "2026-04-30", "2026-01-31 2026-02-28 2026-03-28 2026-04-28")>
-    <InlineData("M2;S0;T15;I2;", "2026-01-15", "2026-05-31", "2026-02-15 2026-04-15")>
+    <InlineData("M1;I1;T0;T4;", "2026-01-05", "2026-02-01", "2026-01-05 2026-01-09 2026-01-12 2026-01-16 2026-01-19 2026-01-23 2026-01-26 2026-01-30")>
+    <InlineData("M2;S0;T31;I1;", "2026-01-15", "2026-04-30", "2026-01-31 2026-02-28 2026-03-31 2026-04-30")>
+    <InlineData("M2;S0;T15;I2;", "2026-01-15", "2026-05-31", "2026-01-15 2026-03-15 2026-05-15")>
     <InlineData("M2;S1;I1;X2;Y3;", "2026-01-01", "2026-03-31", "2026-01-14 2026-02-11 2026-03-11")>
     <InlineData("M2;S1;I1;X3;Y10;", "2026-02-03", "2026-04-30", "2026-02-03 2026-03-03 2026-04-03")>
     <InlineData("M2;S1;I1;X1;Y20;", "2026-08-01", "2026-09-30", "2026-08-03 2026-09-01")>
     <InlineData("M2;S1;I1;X10;Y5;", "2026-01-01", "2026-03-31", "2026-01-30 2026-02-27 2026-03-27")>
     <InlineData("M2;S1;I2;X10;Y10;", "2026-01-10", "2026-07-31", "2026-01-31 2026-03-31 2026-05-31 2026-07-31")>
     <InlineData("M2;S1;I1;X10;Y20;", "2026-05-01", "2026-07-31", "2026-05-29 2026-06-30 2026-07-31")>
-    <InlineData("M3;S0;T29;X2;", "2028-01-01", "2030-12-31", "2028-02-29 2029-02-28 2030-02-28")>
+    <InlineData("M3;S0;T29;X2;", "2028-01-01", "2032-12-31", "2028-02-29 2029-02-28 2030-02-28 2031-02-28 2032-02-29")>
+    <InlineData("M3;S0;T31;X4;", "2026-01-01", "2027-12-31", "2026-04-30 2027-04-30")>
+    <InlineData("M3;S0;T24;X12;", "2026-01-01", "2026-06-30", "")>
     <InlineData("M3;S1;I1;T1;X5;", "2026-06-01", "2028-12-31", "2027-05-03 2028-05-01")>
     <InlineData("M3;S1;I2;T10;X3;", "2026-01-01", "2027-12-31", "2026-03-02 2027-03-02")>
     <InlineData("M3;S1;I1;T20;X8;", "2026-01-01", "2027-12-31", "2026-08-03 2027-08-02")>
@@ -36,7 +39,8 @@ Public Class IntervallTests
         Dim berechnung As New clsBerechnungIntervall
         Dim strIntervall As String = Rule(strRule, strStart, strEnde)
         Dim arrDays() As Date = berechnung.IntervallTage(strIntervall).Keys.Cast(Of Long).OrderBy(Function(l) l).Select(Function(l) New Date(l)).ToArray()
-        Assert.Equal(strExpected.Split(" "c).Select(Function(s) CDate(s)), arrDays)
+        Assert.Equal(strExpected.Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(s) CDate(s)), arrDays)
+        If arrDays.Length = 0 Then Return
         Assert.True(berechnung.imIntervallVorhanden(arrDays(0), strIntervall))
         Assert.False(berechnung.imIntervallVorhanden(arrDays(0).AddDays(-1), strIntervall))
     End Sub
@@ -63,6 +67,9 @@ Public Class IntervallTests
         Assert.Equal(#4/1/2026#, berechnung.getDatumEnde(strIntervall))
         Assert.Equal(#3/1/2026 8:30:00 AM#, berechnung.getZeitStart(strIntervall))
         Assert.Equal(New Date(1900, 1, 1), berechnung.getZeitEnde(strIntervall))
+        ' A rule without a time window holds neither C nor D.
+        Assert.Equal(New Date(1900, 1, 1), berechnung.getZeitStart(Rule("M0;X1;S1;", "2026-03-01", "2026-04-01")))
+        Assert.Equal(New Date(1900, 1, 1), berechnung.getZeitEnde(Rule("M0;X1;S1;", "2026-03-01", "2026-04-01")))
         Assert.False(berechnung.imIntervallVorhanden(#3/1/2026#, ""))
     End Sub
 
@@ -83,6 +90,8 @@ Public Class IntervallTests
     <InlineData("M1;I2;T1;T6;")>
     <InlineData("M2;S0;T15;I3;")>
     <InlineData("M2;S1;I2;X10;Y5;")>
+    <InlineData("M2;S1;I1;X10;Y10;")>
+    <InlineData("M2;S1;I1;X1;Y20;")>
     <InlineData("M3;S0;T24;X12;")>
     <InlineData("M3;S1;I3;T20;X8;")>
     Public Sub DialogWritesBackTheRuleItLoaded(ByVal strRule As String)

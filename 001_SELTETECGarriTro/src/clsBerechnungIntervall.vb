@@ -97,10 +97,8 @@ Public Class clsBerechnungIntervall
             Dim arrIntervallSplit() As String
             arrIntervallSplit = strIntervall.Split(";".ToCharArray)
             strDatum = getToken("D", arrIntervallSplit, 0)
-            ' getToken returns "leer" for a missing D, so the 1900-01-01 fallback applies only
-            ' when D is present with an empty value. A missing D reaches CDate("leer"), and the
-            ' Catch returns Nothing, which is Date.MinValue.
-            If strDatum.Length = 0 Then
+            ' A rule without a time window has no D, and getToken returns "leer" for it.
+            If strDatum.Length = 0 Or strDatum.Equals("leer") Then
                 getZeitEnde = New Date(1900, 1, 1)
             Else
                 getZeitEnde = CDate(strDatum)
@@ -118,7 +116,7 @@ Public Class clsBerechnungIntervall
             arrIntervallSplit = strIntervall.Split(";".ToCharArray)
             strDatum = getToken("C", arrIntervallSplit, 0)
             ' Same rule as in getZeitEnde, for token C.
-            If strDatum.Length = 0 Then
+            If strDatum.Length = 0 Or strDatum.Equals("leer") Then
                 getZeitStart = New Date(1900, 1, 1)
             Else
                 getZeitStart = CDate(strDatum)
@@ -275,22 +273,20 @@ Public Class clsBerechnungIntervall
 
             If CDbl(getToken("S", splitValues, -1)) = 0 Then
                 datBuffer = datStart
-                ' Do ... Loop Until checks only after adding, so datStart is always added even if
-                ' it lies after datEnde. Start on the 1st with I = 3 and end on the 10th gives the
-                ' 1st, 4th, 7th and 10th.
-                Do
+                ' Start on the 1st with I = 3 and end on the 10th gives the 1st, 4th, 7th and 10th.
+                Do Until datBuffer > datEnde
                     hashListe.Add(datBuffer.Ticks, True)
                     datBuffer = datBuffer.AddDays(Math.Max(1, CInt(getToken("I", splitValues, -1))))
-                Loop Until datBuffer > datEnde
+                Loop
             ElseIf CDbl(getToken("S", splitValues, -1)) = 1 Then
                 datBuffer = datStart
-                Do
+                Do Until datBuffer > datEnde
                     If Weekday(datBuffer, FirstDayOfWeek.Monday) <= 5 Then
                         'Wenn es ein Wochentag ist
                         hashListe.Add(datBuffer.Ticks, True)
                     End If
                     datBuffer = datBuffer.AddDays(1)
-                Loop Until datBuffer > datEnde
+                Loop
             End If
 
             Return hashListe
@@ -316,6 +312,7 @@ Public Class clsBerechnungIntervall
             datBuffer = datStart.AddDays(-1)
             Do
                 datBuffer = datBuffer.AddDays(1)
+                If datBuffer > datEnde Then Exit Do
                 ' Weekday with Monday first, minus 1, maps Monday to T0 and Sunday to T6. A day is
                 ' due only when that token is present with an empty value, because an absent token
                 ' comes back as "leer".
@@ -323,11 +320,9 @@ Public Class clsBerechnungIntervall
                     hashListe.Add(datBuffer.Ticks, True)
                 End If
 
-                ' The end check runs only on a Sunday, after skipping I-1 weeks. The remaining
-                ' days of the week that contains datEnde are therefore still walked, and matching
-                ' ones are added. Example with I = 2: from Sunday the 7th the buffer jumps to
-                ' Sunday the 14th and continues on Monday the 15th, which leaves the 8th to the
-                ' 14th out.
+                ' On a Sunday the loop skips I-1 weeks. Example with I = 2: from Sunday the 7th the
+                ' buffer jumps to Sunday the 14th and continues on Monday the 15th, which leaves the
+                ' 8th to the 14th out.
                 If Weekday(datBuffer, FirstDayOfWeek.Monday) = 7 Then
                     'Es ist das Ende einer Woche
                     datBuffer = datBuffer.AddDays(7 * (Math.Max(1, CInt(getToken("I", splitValues, -1))) - 1))
@@ -356,23 +351,18 @@ Public Class clsBerechnungIntervall
             Dim hashListe As New Hashtable
 
             If CDbl(getToken("S", splitValues, -1)) = 0 Then
-                ' The test is strictly less, so when datStart falls on day T itself, the first
-                ' dose moves to the next month. DateSerial rolls over month 13 into January of the
-                ' next year, and a day beyond the month's length into the following month: T = 31
-                ' in April gives the 1st of May.
-                If datStart.Day < CInt(getToken("T", splitValues, -1)) Then
-                    datBuffer = DateSerial(Year(datStart), Month(datStart), CInt(getToken("T", splitValues, -1)))
-                Else
-                    datBuffer = DateSerial(Year(datStart), Month(datStart) + 1, CInt(getToken("T", splitValues, -1)))
+                ' Day T of January, moved on by AddMonths, is day T of the due month, or its last
+                ' day where the month is shorter: T = 31 gives the 31st of January, the 28th of
+                ' February and the 31st of March.
+                datBuffer = DateSerial(Year(datStart), 1, CInt(getToken("T", splitValues, -1))).AddMonths(Month(datStart) - 1)
+                If datBuffer < datStart Then
+                    datBuffer = DateSerial(Year(datStart), 1, CInt(getToken("T", splitValues, -1))).AddMonths(Month(datStart))
                 End If
 
-                Do
+                Do Until datBuffer > datEnde
                     hashListe.Add(datBuffer.Ticks, True)
-                    ' AddMonths clamps to the month's last day, and the clamped day is kept
-                    ' afterwards. Starting on the 31st of January, the next dates are the 28th or
-                    ' 29th of February and then the same day in March.
-                    datBuffer = datBuffer.AddMonths(Math.Max(1, CInt(getToken("I", splitValues, -1))))
-                Loop Until (datBuffer > datEnde)
+                    datBuffer = DateSerial(Year(datBuffer), 1, CInt(getToken("T", splitValues, -1))).AddMonths(Month(datBuffer) - 1 + Math.Max(1, CInt(getToken("I", splitValues, -1))))
+                Loop
 
             ElseIf CDbl(getToken("S", splitValues, -1)) = 1 Then
 
@@ -404,29 +394,29 @@ Public Class clsBerechnungIntervall
                             datBuffer = DateAdd("ww", intWochentagnummer - 1, datBuffer)
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1)), 1)
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) = intWochentagart
                                 datBuffer = datBuffer.AddDays(1)
                             Loop
                             datBuffer = DateAdd("ww", intWochentagnummer - 1, datBuffer)
-                        Loop Until (datBuffer > datEnde)
+                        Loop
                     ElseIf intWochentagart = 10 Then
 
                         'Wenn es der n-te Tag im Monat sein soll (unabhängig vom Wochentag)
                         datBuffer = DateSerial(Year(datStart), Month(datStart), intWochentagnummer)
-                        ' Unlike the S = 0 case, a start on the same day is kept here, because the
-                        ' test is strictly less than datStart.
+                        ' A start on the same day is kept, because the test is strictly less than
+                        ' datStart.
                         If datBuffer < datStart Then
                             'Wenn das Datum vor dem aktuellen liegt (Startdatum) dann Datum auf nächsten Monat
                             datBuffer = DateSerial(Year(datStart), Month(datStart) + 1, intWochentagnummer)
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = datBuffer.AddMonths(Math.Max(1, CInt(getToken("I", splitValues, -1))))
-                        Loop Until (datBuffer > datEnde)
+                        Loop
                     ElseIf intWochentagart = 20 Then
                         ' Begins on the last day of the previous month, so that the first AddDays
                         ' lands on day 1 and every Monday to Friday is counted. In a month that
@@ -451,7 +441,7 @@ Public Class clsBerechnungIntervall
                             Loop Until (tageDazu = intWochentagnummer)
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = datBuffer.AddMonths(CInt(getToken("I", splitValues, 0)))
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), Month(datBuffer), 1))
@@ -462,7 +452,7 @@ Public Class clsBerechnungIntervall
                                     tageDazu = tageDazu + 1
                                 End If
                             Loop Until (tageDazu = intWochentagnummer)
-                        Loop Until (datBuffer > datEnde)
+                        Loop
                     End If
 
                 ElseIf intWochentagart < 10 Then
@@ -477,21 +467,21 @@ Public Class clsBerechnungIntervall
                             Loop
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1) + 1), 1))
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) = intWochentagart
                                 datBuffer = datBuffer.AddDays(-1)
                             Loop
-                        Loop Until (datBuffer > datEnde)
+                        Loop
 
                 Else
                     If intWochentagart = 10 Then
                         datBuffer = DateAdd("d", -1, DateSerial(Year(datStart), Month(datStart) + 1, 1))
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1) + 1), 1))
-                        Loop Until (datBuffer > datEnde)
+                        Loop
 
                     ElseIf intWochentagart = 20 Then
                         datBuffer = DateAdd("d", -1, DateSerial(Year(datStart), Month(datStart) + 1, 1))
@@ -507,13 +497,13 @@ Public Class clsBerechnungIntervall
                             Loop
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1) + 1), 1))
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) < 6 'Sa oder So
                                 datBuffer = datBuffer.AddDays(-1)
                             Loop
-                        Loop Until (datBuffer > datEnde)
+                        Loop
                     End If
                 End If
 
@@ -540,17 +530,15 @@ Public Class clsBerechnungIntervall
 
             ' Yearly dates always advance by exactly one year per step.
             If CDbl(getToken("S", splitValues, -1)) = 0 Then
-                ' DateSerial rolls impossible days over: the 29th of February in a non-leap year
-                ' becomes the 1st of March.
-                datBuffer = DateSerial(Year(datStart), CInt(getToken("X", splitValues, -1)), CInt(getToken("T", splitValues, -1)))
-                If datBuffer < datStart Then datBuffer = DateSerial(Year(datStart) + 1, CInt(getToken("X", splitValues, -1)), CInt(getToken("T", splitValues, -1)))
+                ' As in the monthly rule, day T of month X or the month's last day: the 29th of
+                ' February falls on the 28th in a non-leap year.
+                datBuffer = DateSerial(Year(datStart), 1, CInt(getToken("T", splitValues, -1))).AddMonths(CInt(getToken("X", splitValues, -1)) - 1)
+                If datBuffer < datStart Then datBuffer = DateSerial(Year(datStart) + 1, 1, CInt(getToken("T", splitValues, -1))).AddMonths(CInt(getToken("X", splitValues, -1)) - 1)
 
-                Do
+                Do Until datBuffer > datEnde
                     hashListe.Add(datBuffer.Ticks, True)
-                    ' AddYears from the 29th of February gives the 28th of February in the
-                    ' following year.
-                    datBuffer = datBuffer.AddYears(1)
-                Loop Until datBuffer > datEnde
+                    datBuffer = DateSerial(Year(datBuffer) + 1, 1, CInt(getToken("T", splitValues, -1))).AddMonths(CInt(getToken("X", splitValues, -1)) - 1)
+                Loop
 
             ElseIf CDbl(getToken("S", splitValues, -1)) = 1 Then
                 Dim intWochentagnummer As Integer = CInt(getToken("I", splitValues, -1))
@@ -578,14 +566,14 @@ Public Class clsBerechnungIntervall
                             datBuffer = datBuffer.AddDays((intWochentagnummer - 1) * 7)
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateSerial(Year(datBuffer) + 1, monat, 1)
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) = intWochentagart
                                 datBuffer = datBuffer.AddDays(1)
                             Loop
                             datBuffer = datBuffer.AddDays((intWochentagnummer - 1) * 7)
-                        Loop Until (datBuffer > datEnde)
+                        Loop
 
                     ElseIf intWochentagart = 10 Then
                         'Wenn es der n-te Tag im Monat sein soll (unabhängig vom Wochentag)
@@ -595,10 +583,10 @@ Public Class clsBerechnungIntervall
                             datBuffer = DateSerial(Year(datStart) + 1, monat, intWochentagnummer)
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateSerial(Year(datBuffer) + 1, monat, intWochentagnummer)
-                        Loop Until (datBuffer > datEnde)
+                        Loop
 
                     ElseIf intWochentagart = 20 Then
                         datBuffer = DateAdd("d", -1, DateSerial(Year(datStart), monat, 1))
@@ -621,7 +609,7 @@ Public Class clsBerechnungIntervall
                             Loop Until (tageDazu = intWochentagnummer)
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer) + 1, monat, 1))
                             tageDazu = 0
@@ -631,7 +619,7 @@ Public Class clsBerechnungIntervall
                                     tageDazu = tageDazu + 1
                                 End If
                             Loop Until (tageDazu = intWochentagnummer)
-                        Loop Until (datBuffer > datEnde)
+                        Loop
                     End If
 
                 Else
@@ -652,7 +640,7 @@ Public Class clsBerechnungIntervall
                             Loop
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             ' monat + 1 = 13 rolls into January of the next year, so for December
                             ' this yields the 31st of December.
@@ -660,7 +648,7 @@ Public Class clsBerechnungIntervall
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) = intWochentagart
                                 datBuffer = datBuffer.AddDays(-1)
                             Loop
-                        Loop Until (datBuffer > datEnde)
+                        Loop
 
                     ElseIf intWochentagart = 10 Then
                         'datBuffer wird auf den letzten Tag des Monats gesetzt
@@ -672,10 +660,10 @@ Public Class clsBerechnungIntervall
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datStart) + 1, monat + 1, 1))
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer) + 1, monat + 1, 1))
-                        Loop Until (datBuffer > datEnde)
+                        Loop
 
                     ElseIf intWochentagart = 20 Then
                         'datBuffer wird auf ersten Tag des folgenden Monats gesetzt
@@ -693,13 +681,13 @@ Public Class clsBerechnungIntervall
                             Loop
                         End If
 
-                        Do
+                        Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer) + 1, monat + 1, 1))
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) < 6
                                 datBuffer = datBuffer.AddDays(-1)
                             Loop
-                        Loop Until (datBuffer > datEnde)
+                        Loop
                     End If
                 End If
             End If

@@ -170,8 +170,8 @@ Public Class frmSelectIntervall
             Me.cboSerieMonatlichTag.ValueMember = "ID"
             Me.cboSerieMonatlichTag.DisplayMember = "Bezeichnung"
             Me.cboSerieMonatlichTag.Items.Clear()
-            ' This list has only weekdays with IDs 1 to 7. The yearly list also has Tag (10) and
-            ' Arbeitstag (20), so a monthly Y of 10 or 20 matches no item here.
+            Me.cboSerieMonatlichTag.Items.Add(New clsItemdata("Tag", 10))
+            Me.cboSerieMonatlichTag.Items.Add(New clsItemdata("Arbeitstag", 20))
             Me.cboSerieMonatlichTag.Items.Add(New clsItemdata("Montag", 1))
             Me.cboSerieMonatlichTag.Items.Add(New clsItemdata("Dienstag", 2))
             Me.cboSerieMonatlichTag.Items.Add(New clsItemdata("Mittwoch", 3))
