@@ -49,7 +49,7 @@ Public Class GarriTroTests
         For Each strFile As String In {ErrorLog, strLog2}
             If IO.File.Exists(strFile) Then IO.File.Delete(strFile)
         Next
-        Dim strOut As String = Child.Run("GarriTroTests.ReportError", "True")
+        Dim strOut As String = Child.Run("GarriTroTests.ReportError", "True", "1")
         Assert.Equal("", strOut)
         For Each strFile As String In {ErrorLog, strLog2}
             Dim strReport As String = IO.File.ReadAllText(strFile)
@@ -62,15 +62,20 @@ Public Class GarriTroTests
             Assert.Contains("Message: innen", strReport)
             Assert.Contains("StackTrace Information", strReport)
         Next
-        strOut = Child.Run("GarriTroTests.ReportError", "False")
+        strOut = Child.Run("GarriTroTests.ReportError", "False", "1")
         Assert.StartsWith("Es ist ein dokumentierter Fehler aufgetreten. " & vbCrLf & "außen", strOut)
+        Assert.DoesNotContain("scenario returned", strOut)
+        ' The language given with the call, on a handler made with German.
+        strOut = Child.Run("GarriTroTests.ReportError", "False", "2")
+        Assert.StartsWith("An runtime error occured. " & vbCrLf & "außen", strOut)
         Assert.DoesNotContain("scenario returned", strOut)
     End Sub
 
     ''' <summary>
-    ''' Child scenario: an exception with an inner one is reported.
+    ''' Child scenario: an exception with an inner one is reported; with language 2 through the
+    ''' call that names the language.
     ''' </summary>
-    Public Shared Sub ReportError(ByVal strSilent As String)
+    Public Shared Sub ReportError(ByVal strSilent As String, ByVal strLanguage As String)
         Dim cfg As clsConfig = NewConfig()
         cfg.SetOption("Exception/FileName", ErrorLog)
         cfg.SetOption("Exception/LogFileName2", ErrorLog & ".2")
@@ -78,6 +83,7 @@ Public Class GarriTroTests
         Try
             Throw New ArgumentException("außen", New InvalidOperationException("innen"))
         Catch ex As Exception
+            If strLanguage = "2" Then Call New clsErrorHandler(1).ErrorHandler(ex, New Specialized.NameValueCollection, 2)
             Call New clsErrorHandler(1).ErrorHandler(ex, "Zusatz", "SELECT 1", CBool(strSilent))
         End Try
     End Sub
@@ -216,6 +222,7 @@ Public Class GarriTroTests
         dt.Columns.Add("Datum", GetType(Date))
         dt.Columns.Add("Anzahl", GetType(Integer))
         dt.Rows.Add(12.5D, "Öffnen", "Drucken", "Info", "rot", True, False, #3/4/2026#, 150)
+        dt.Rows.Add(3D, "Schließen", "Senden", "", "rot", False, False, #3/5/2026#, 1)
 
         Dim button As New clsGridstyles.myDataGridButtonColumn("Knopf", "Knopf")
         Dim xpButton As New clsGridstyles.myDataGridXPButtonColumn("XP", "XP")
@@ -248,9 +255,19 @@ Public Class GarriTroTests
             If intColumn = 7 Then Assert.Equal("04.03.2026", picker.picker.Text)
         Next
         grid.CurrentCell = New DataGridCell(0, 0)
+        ' Mouse clicks as the grid gets them: on the current cell, then on a cell of another row.
+        grid.CurrentCell = New DataGridCell(0, 1)
+        For Each cell As DataGridCell In {New DataGridCell(0, 1), New DataGridCell(1, 2)}
+            Dim rect As Drawing.Rectangle = grid.GetCellBounds(cell)
+            Dim args As New MouseEventArgs(MouseButtons.Left, 1, rect.X + 5, rect.Y + 5, 0)
+            For Each strMethod As String In {"OnMouseDown", "OnMouseUp"}
+                GetType(DataGrid).GetMethod(strMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {args})
+            Next
+            Application.DoEvents()
+        Next
         f.Close()
 
-        Assert.Equal({"Knopf Öffnen", "XP Drucken", "Auswahl grün"}, lstClicked)
+        Assert.Equal({"Auswahl grün", "Knopf Öffnen", "XP Senden"}, lstClicked)
         Assert.Equal(Drawing.Color.Red, label.BackColor)
         Assert.Equal("grün", dt.Rows(0)("Auswahl"))
         Assert.Equal(99, dt.Rows(0)("Anzahl"))

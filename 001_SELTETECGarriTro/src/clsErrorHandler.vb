@@ -75,6 +75,7 @@ Public Class clsErrorHandler
     Public Sub ErrorHandler(ByVal ex As Exception _
     , ByVal additionalInfo As Collections.Specialized.NameValueCollection _
     , ByVal intLanguage As Integer)
+        m_intLanguage = intLanguage
         ErrorHandler(ex, additionalInfo, False)
     End Sub
 #End Region

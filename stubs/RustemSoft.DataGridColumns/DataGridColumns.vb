@@ -112,15 +112,27 @@ Namespace DataGridColumns
     End Class
 
     ''' <summary>
-    ''' Shows its cells as buttons; a click on a cell raises OnCellClick with the cell's text.
+    ''' Shows its cells as buttons; a left click on a cell of this column raises OnCellClick once,
+    ''' with that cell's text, whichever cell is current.
     ''' </summary>
     Public MustInherit Class DataGridCellButtonColumn
         Inherits DataGridLabelColumn
 
+        Private m_Grid As DataGrid
+
         Protected MustOverride Sub OnCellClick(ByVal strValue As String)
 
-        Protected Overrides Sub Edit(ByVal source As CurrencyManager, ByVal rowNum As Integer, ByVal bounds As Rectangle, ByVal blnReadOnly As Boolean, ByVal instantText As String, ByVal cellIsVisible As Boolean)
-            OnCellClick(FormatValue(GetColumnValueAtRow(source, rowNum)))
+        Protected Overrides Sub SetDataGridInColumn(ByVal value As DataGrid)
+            If m_Grid IsNot Nothing Then RemoveHandler m_Grid.MouseUp, AddressOf GridMouseUp
+            m_Grid = value
+            If m_Grid IsNot Nothing Then AddHandler m_Grid.MouseUp, AddressOf GridMouseUp
+        End Sub
+
+        Private Sub GridMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+            Dim hit As DataGrid.HitTestInfo = m_Grid.HitTest(e.X, e.Y)
+            If e.Button = MouseButtons.Left AndAlso hit.Type = DataGrid.HitTestType.Cell AndAlso hit.Column = DataGridTableStyle.GridColumnStyles.IndexOf(Me) Then
+                OnCellClick(FormatValue(m_Grid(hit.Row, hit.Column)))
+            End If
         End Sub
 
         Protected Overrides Sub PaintValue(ByVal g As Graphics, ByVal bounds As Rectangle, ByVal value As Object, ByVal foreBrush As Brush)
