@@ -48,6 +48,12 @@ Public Class SyncUpdateTests
                 Return fInfo
             End Get
         End Property
+
+        Public ReadOnly Property PDAName() As String
+            Get
+                Return getPDAName()
+            End Get
+        End Property
     End Class
 
     Private Shared Function NewFolder(ByVal strName As String) As String
@@ -87,6 +93,9 @@ Public Class SyncUpdateTests
         IO.File.WriteAllText(strLokal & "/sync.log", New String("x"c, 100001))
         sync.Info.CheckFilesize()
         Assert.False(IO.File.Exists(strLokal & "/sync.log"))
+
+        IO.File.WriteAllText(strDevice & "/registry.txt", "Platform\Name=CE")
+        Assert.Equal("unbekannt", sync.PDAName)
     End Sub
 
     <Fact>

@@ -125,17 +125,29 @@ Public Class CERegistryKey
         m_strKey = strKey
     End Sub
 
+    ''' <summary>
+    ''' Nothing when the registry file holds no value below the key, as for a missing key.
+    ''' </summary>
     Public Function OpenSubKey(ByVal strSubKey As String) As CERegistryKey
-        Return New CERegistryKey(If(m_strKey = "", strSubKey, m_strKey & "\" & strSubKey))
+        Dim key As New CERegistryKey(If(m_strKey = "", strSubKey, m_strKey & "\" & strSubKey))
+        If Not Lines().Any(Function(strLine) strLine.StartsWith(key.m_strKey & "\", StringComparison.OrdinalIgnoreCase)) Then Return Nothing
+        Return key
+    End Function
+
+    ''' <summary>
+    ''' The lines of the registry file; none when the device or the file is missing.
+    ''' </summary>
+    Private Shared Function Lines() As String()
+        Dim strFolder As String = RAPI.DeviceFolder()
+        If strFolder Is Nothing OrElse Not File.Exists(Path.Combine(strFolder, "registry.txt")) Then Return New String() {}
+        Return File.ReadAllLines(Path.Combine(strFolder, "registry.txt"))
     End Function
 
     ''' <summary>
     ''' Nothing when the device, its registry file or the value is missing.
     ''' </summary>
     Public Function GetValue(ByVal strName As String) As Object
-        Dim strFolder As String = RAPI.DeviceFolder()
-        If strFolder Is Nothing OrElse Not File.Exists(Path.Combine(strFolder, "registry.txt")) Then Return Nothing
-        For Each strLine As String In File.ReadAllLines(Path.Combine(strFolder, "registry.txt"))
+        For Each strLine As String In Lines()
             Dim intPos As Integer = strLine.IndexOf("="c)
             If intPos > 0 AndAlso String.Equals(strLine.Substring(0, intPos), m_strKey & "\" & strName, StringComparison.OrdinalIgnoreCase) Then
                 Return strLine.Substring(intPos + 1)
