@@ -118,7 +118,8 @@ Public Class MomTests
                                   intPaused = Recorded().Rows.Count
                                   Dim rowFirst As DataRow = Recorded().Rows(0), rowLast As DataRow = Recorded().Rows(intPaused - 1)
                                   Assert.Equal(0.0, CDbl(rowFirst("Received (kB/s)")))
-                                  Assert.Equal(CDbl(rowLast("Received (kB)")) - CDbl(Recorded().Rows(intPaused - 2)("Received (kB)")), CDbl(rowLast("Received (kB/s)")), 6)
+                                  ' The rise divided by the rate gives the seconds since the previous row.
+                                  Assert.InRange((CDbl(rowLast("Received (kB)")) - CDbl(Recorded().Rows(intPaused - 2)("Received (kB)"))) / CDbl(rowLast("Received (kB/s)")), 0.5, 1.6)
                                   Dim dblBytes As Double = CDbl(rowLast("Received (kB)")) * 1024
                                   Assert.Equal(Math.Round(dblBytes), dblBytes, 6)
                                   Assert.True(CInt(rowLast("Queries")) > CInt(rowFirst("Queries")))
@@ -126,11 +127,18 @@ Public Class MomTests
                                   Assert.Equal(SoftwareFX.ChartFX.Lite.DataType.Value, g_fMain.chrtMain.DataType(13))
                                   Ui.Later(Sub()
                                                Assert.Equal(intPaused, Recorded().Rows.Count)
-                                               Ui.Press(g_fMain.tbarMain, g_fMain.tbbStop)
-                                               Assert.Equal(0, Recorded().Rows.Count)
-                                               Assert.Null(g_fMain.chrtMain.DataSource)
-                                               g_fMain.Close()
-                                           End Sub, 1500)
+                                               Ui.Press(g_fMain.tbarMain, g_fMain.tbbStart)
+                                               Ui.Later(Sub()
+                                                            Ui.Press(g_fMain.tbarMain, g_fMain.tbbPause)
+                                                            ' The first row after the pause is measured over the pause too.
+                                                            Dim rowResumed As DataRow = Recorded().Rows(intPaused)
+                                                            Assert.True((CDbl(rowResumed("Received (kB)")) - CDbl(Recorded().Rows(intPaused - 1)("Received (kB)"))) / CDbl(rowResumed("Received (kB/s)")) > 2.5)
+                                                            Ui.Press(g_fMain.tbarMain, g_fMain.tbbStop)
+                                                            Assert.Equal(0, Recorded().Rows.Count)
+                                                            Assert.Null(g_fMain.chrtMain.DataSource)
+                                                            g_fMain.Close()
+                                                        End Sub, 1500)
+                                           End Sub, 2500)
                               End Sub, 3500)
                  End Sub)
         Assert.InRange(intPaused, 2, 4)

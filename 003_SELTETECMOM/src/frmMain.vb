@@ -15,6 +15,7 @@ Partial Public Class frmMain
     Private m_dtDaten As DataTable
     Private m_blnLock As Boolean = False
     Private m_datProgrammstart As Date
+    Private m_datLetzteZeile As Date
 
 #End Region
 
@@ -697,7 +698,8 @@ Partial Public Class frmMain
             dtrData = m_dtDaten.NewRow
 
             ' Timestamp rein
-            dtrData("Timestamp") = Now
+            Dim datJetzt As Date = Now
+            dtrData("Timestamp") = datJetzt
 
             ' Daten in die neue Zeile schreiben
             Dim mySpalte As clsDBSpalte
@@ -728,17 +730,18 @@ Partial Public Class frmMain
                         dtrData(mySpalte.Index) = 0
                     Else
                         Dim dlbDiff As Double
-                        ' Rate per second is the rise of the source column since the previous tick
-                        ' divided by the interval in seconds: 1500 now, 1200 before and 2000 ms
-                        ' give 300 / 2 = 150.
+                        ' Rate per second is the rise of the source column since the previous row
+                        ' divided by the seconds between the two rows: 1500 now, 1200 two seconds
+                        ' before give 300 / 2 = 150, also after a pause.
                         dlbDiff = dtrData(mySpalte.IndexQuelle) - dtrLast(mySpalte.IndexQuelle)
-                        dtrData(mySpalte.Index) = dlbDiff / (timer.Interval * 0.001)
+                        dtrData(mySpalte.Index) = dlbDiff / datJetzt.Subtract(m_datLetzteZeile).TotalSeconds
                     End If
                 End If
             Next
 
             ' Neue Zeile an DT anhängen
             m_dtDaten.Rows.Add(dtrData)
+            m_datLetzteZeile = datJetzt
 
         Catch exc As Exception
 
