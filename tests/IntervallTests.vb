@@ -26,6 +26,11 @@ Public Class IntervallTests
     <InlineData("M2;S1;I1;X10;Y5;", "2026-01-01", "2026-03-31", "2026-01-30 2026-02-27 2026-03-27")>
     <InlineData("M2;S1;I2;X10;Y10;", "2026-01-10", "2026-07-31", "2026-01-31 2026-03-31 2026-05-31 2026-07-31")>
     <InlineData("M2;S1;I1;X10;Y20;", "2026-05-01", "2026-07-31", "2026-05-29 2026-06-30 2026-07-31")>
+    <InlineData("M2;S1;X2;Y3;", "2026-01-01", "2026-03-31", "2026-01-14 2026-02-11 2026-03-11")>
+    <InlineData("M2;S1;X1;Y20;", "2026-08-01", "2026-09-30", "2026-08-03 2026-09-01")>
+    <InlineData("M2;S1;X10;Y5;", "2026-01-01", "2026-03-31", "2026-01-30 2026-02-27 2026-03-27")>
+    <InlineData("M2;S1;X10;Y10;", "2026-01-10", "2026-03-31", "2026-01-31 2026-02-28 2026-03-31")>
+    <InlineData("M2;S1;X10;Y20;", "2026-05-01", "2026-07-31", "2026-05-29 2026-06-30 2026-07-31")>
     <InlineData("M3;S0;T29;X2;", "2028-01-01", "2032-12-31", "2028-02-29 2029-02-28 2030-02-28 2031-02-28 2032-02-29")>
     <InlineData("M3;S0;T31;X4;", "2026-01-01", "2027-12-31", "2026-04-30 2027-04-30")>
     <InlineData("M3;S0;T24;X12;", "2026-01-01", "2026-06-30", "")>
@@ -50,6 +55,8 @@ Public Class IntervallTests
     <InlineData("M1;I2;T0;T2;T4;", True, 3 / 14)>
     <InlineData("M1;I2;T0;T2;T4;", False, 1.0)>
     <InlineData("M2;S0;T1;I3;", True, 1 / 91.2)>
+    <InlineData("M1;T0;T2;T4;", True, 3 / 7)>
+    <InlineData("M2;S0;T1;", True, 1 / 30.4)>
     <InlineData("M3;S0;T1;X1;", True, 1 / 365)>
     Public Sub DosesPerDay(ByVal strRule As String, ByVal blnDurchschnitt As Boolean, ByVal dblExpected As Double)
         Assert.Equal(dblExpected, New clsBerechnungIntervall().getAnzahlProTagImIntervall(Rule(strRule, "2026-01-01", "2026-12-31"), blnDurchschnitt), 9)

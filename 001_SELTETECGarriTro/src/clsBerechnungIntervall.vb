@@ -166,13 +166,13 @@ Public Class clsBerechnungIntervall
                                 dblAnzahlTage += 1
                             End If
                         Next
-                        getAnzahlProTagImIntervall = dblAnzahlTage / (7 * CDbl(getToken("I", arrIntervallSplit, -1)))
+                        getAnzahlProTagImIntervall = dblAnzahlTage / (7 * Math.Max(1, CDbl(getToken("I", arrIntervallSplit, -1))))
 
                     ' 30.4 stands for the days in a month; I = 3 gives 1 / 91.2, about 0.011 doses
                     ' per day.
                     Case 2
                         'Betrachte durchschnittliche Anzahl über einen Monat (monatlich)
-                        getAnzahlProTagImIntervall = 1 / (CDbl(getToken("I", arrIntervallSplit, -1)) * 30.4)
+                        getAnzahlProTagImIntervall = 1 / (Math.Max(1, CDbl(getToken("I", arrIntervallSplit, -1))) * 30.4)
                     ' The yearly rate always uses 365 days and does not read I.
                     Case 3
                         'Betrachte durchschnittliche Anzahl über ein Jahr (jährlich)
@@ -396,7 +396,7 @@ Public Class clsBerechnungIntervall
 
                         Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
-                            datBuffer = DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1)), 1)
+                            datBuffer = DateSerial(Year(datBuffer), CInt(Month(datBuffer) + Math.Max(1, CInt(getToken("I", splitValues, -1)))), 1)
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) = intWochentagart
                                 datBuffer = datBuffer.AddDays(1)
                             Loop
@@ -443,7 +443,7 @@ Public Class clsBerechnungIntervall
 
                         Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
-                            datBuffer = datBuffer.AddMonths(CInt(getToken("I", splitValues, 0)))
+                            datBuffer = datBuffer.AddMonths(Math.Max(1, CInt(getToken("I", splitValues, -1))))
                             datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), Month(datBuffer), 1))
                             tageDazu = 0
                             Do
@@ -469,7 +469,7 @@ Public Class clsBerechnungIntervall
 
                         Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
-                            datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1) + 1), 1))
+                            datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + Math.Max(1, CInt(getToken("I", splitValues, -1))) + 1), 1))
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) = intWochentagart
                                 datBuffer = datBuffer.AddDays(-1)
                             Loop
@@ -480,7 +480,7 @@ Public Class clsBerechnungIntervall
                         datBuffer = DateAdd("d", -1, DateSerial(Year(datStart), Month(datStart) + 1, 1))
                         Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
-                            datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1) + 1), 1))
+                            datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + Math.Max(1, CInt(getToken("I", splitValues, -1))) + 1), 1))
                         Loop
 
                     ElseIf intWochentagart = 20 Then
@@ -499,7 +499,7 @@ Public Class clsBerechnungIntervall
 
                         Do Until datBuffer > datEnde
                             hashListe.Add(datBuffer.Ticks, True)
-                            datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + getToken("I", splitValues, -1) + 1), 1))
+                            datBuffer = DateAdd("d", -1, DateSerial(Year(datBuffer), CInt(Month(datBuffer) + Math.Max(1, CInt(getToken("I", splitValues, -1))) + 1), 1))
                             Do Until Weekday(datBuffer, FirstDayOfWeek.Monday) < 6 'Sa oder So
                                 datBuffer = datBuffer.AddDays(-1)
                             Loop
