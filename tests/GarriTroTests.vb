@@ -144,8 +144,8 @@ Public Class GarriTroTests
         Assert.Equal("-", commons.NZ(DBNull.Value, "-"))
         Assert.Equal(#1/2/2026#, commons.NZ(#1/2/2026#, Date.MinValue))
         Dim nl As String = Environment.NewLine
-        Assert.Equal(0, commons.countLines("eine Zeile"))
-        Assert.Equal(2 * nl.Length, commons.countLines("a" & nl & "b" & nl & "c"))
+        Assert.Equal(1, commons.countLines("eine Zeile"))
+        Assert.Equal(3, commons.countLines("a" & nl & "b" & nl & "c"))
         Assert.Equal({"Guten Morgen", "Welt"}, clsCommons.WordWrap("Guten Morgen Welt", 10).ToArray())
         Assert.Equal({"kurz", "noch ein Satz"}, clsCommons.WordWrap("kurz" & nl & "noch ein Satz", 20).ToArray())
         Assert.Equal({"Donaudampfschifffahrt"}, clsCommons.WordWrap(" Donaudampfschifffahrt ", 5).ToArray())
@@ -169,8 +169,7 @@ Public Class GarriTroTests
         commons.myMessageBox(strLang)
         Ui.OnMessage(Sub(strText) lstTexts.Add(strText))
         commons.myMessageBoxQuestion("Kurz?")
-        Dim arrExpected() As String = strLang.Split(Environment.NewLine.ToCharArray)
-        Assert.Equal(String.Join(Environment.NewLine, arrExpected, 0, 12) & " (gekürzt...)", lstTexts(0))
+        Assert.Equal(String.Join(Environment.NewLine, Enumerable.Range(1, 12).Select(Function(i) "Zeile" & i)) & " (gekürzt...)", lstTexts(0))
         Assert.Equal("Kurz?", lstTexts(1))
     End Sub
 

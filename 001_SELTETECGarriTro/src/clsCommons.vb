@@ -145,8 +145,11 @@ Public Class clsCommons
             g_Config.SetOption("UI/" & strType & "/LocationX", f.Location.X)
             g_Config.SetOption("UI/" & strType & "/LocationY", f.Location.Y)
         End If
-        ' The window state is always saved, and openForm restores it after size and location.
-        g_Config.SetOption("UI/" & strType & "/WindowsState", f.WindowState)
+        ' The window state is saved unless minimized, and openForm restores it after size and
+        ' location.
+        If f.WindowState <> FormWindowState.Minimized Then
+            g_Config.SetOption("UI/" & strType & "/WindowsState", f.WindowState)
+        End If
     Catch ex As Exception
         g_Errorhandler.ErrorHandler(ex)
     End Try
@@ -287,10 +290,8 @@ Public Class clsCommons
     #Region "Public Function countLines(String s) As Integer"
         Public Function countLines(ByVal s As String) As Integer
             Try
-                ' Split treats CR and LF as separate separators, so each CRLF yields an extra
-                ' empty piece. "a" & vbCrLf & "b" splits into {"a", "", "b"} and returns 2, so
-                ' the result counts separator characters, not lines.
-                Return UBound(s.Split(Environment.NewLine.ToCharArray))
+                ' The text is split at each whole line break: "a" & vbCrLf & "b" gives 2.
+                Return UBound(s.Split(New String() {Environment.NewLine}, StringSplitOptions.None)) + 1
             Catch ex As Exception
                 g_Errorhandler.ErrorHandler(ex)
                 Return 0
@@ -383,11 +384,10 @@ Public Class clsCommons
 #region "Public Function myMessageBox"
 Public Function myMessageBox(ByVal strPrompt As string, Optional ByVal Buttons As MsgBoxStyle = MsgBoxStyle.OkOnly, Optional ByVal strTitle As String = "SELTETEC Meldung") As MsgBoxResult
     Try
-        ' The limit counts CR and LF characters, as countLines does. Thirteen or more trigger
-        ' shortening, and the first 12 split pieces are kept, which for CRLF text means six
-        ' text lines plus their empty partners.
-        If ubound(strPrompt.Split(Environment.NewLine.ToCharArray))>12 Then
-            Dim strBuffer() As String = strPrompt.Split(Environment.NewLine.ToCharArray)
+        ' The limit counts line breaks. Thirteen or more trigger shortening, and the first 12
+        ' lines are kept.
+        If ubound(strPrompt.Split(New String() {Environment.NewLine}, StringSplitOptions.None))>12 Then
+            Dim strBuffer() As String = strPrompt.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
             strPrompt = string.Join(Environment.NewLine, strBuffer, 0,12) & " (gekürzt...)"
         End If
         Return MsgBox(strPrompt, Buttons, strTitle)
@@ -400,8 +400,8 @@ End Function
 #Region "Public Function myMessageBoxQuestion"
 Public Function myMessageBoxQuestion(ByVal strPrompt As string,  Optional ByVal strTitle As String = "SELTETEC Meldung") As MsgBoxResult
     Try
-        If ubound(strPrompt.Split(Environment.NewLine.ToCharArray))>12 Then
-            Dim strBuffer() As String = strPrompt.Split(Environment.NewLine.ToCharArray)
+        If ubound(strPrompt.Split(New String() {Environment.NewLine}, StringSplitOptions.None))>12 Then
+            Dim strBuffer() As String = strPrompt.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
             strPrompt = string.Join(Environment.NewLine, strBuffer, 0,12) & " (gekürzt...)"
         End If
         Return MsgBox(strPrompt, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, strTitle)
@@ -441,6 +441,8 @@ Public Function COMPortAvailable(ByVal intComport As Integer) As Boolean
         Return False
     Catch ex As Exception
         Return False
+    Finally
+        If Not mykey Is Nothing Then mykey.Close()
     End Try
 End Function
 #End Region

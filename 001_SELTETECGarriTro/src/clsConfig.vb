@@ -8,17 +8,19 @@ Public Class clsConfig
     Dim m_xmlDocument As New XmlDocument
 
     Public Sub Store()
+        Dim objWriter As XmlTextWriter
 
         Try
 
-            Dim objWriter As New XmlTextWriter(m_strConfigFileName, Nothing)
+            objWriter = New XmlTextWriter(m_strConfigFileName, Nothing)
             objWriter.Formatting = Formatting.Indented
             m_xmlDocument.Save(objWriter)
-            objWriter.Close()
 
         Catch ex As UnauthorizedAccessException
         Catch ex As Exception
             MsgBox("Fehler in Config: " + ex.ToString)
+        Finally
+            If Not objWriter Is Nothing Then objWriter.Close()
         End Try
 
     End Sub

@@ -392,8 +392,6 @@ Public MustInherit Class clsSynchroHelper
                 End If
             Loop Until s Is Nothing
 
-            srDateien.Close()
-
             Return True
 
         Catch ex As Exception
@@ -407,6 +405,8 @@ Public MustInherit Class clsSynchroHelper
 
             Return False
 
+        Finally
+            If Not srDateien Is Nothing Then srDateien.Close()
         End Try
 
     End Function
