@@ -57,6 +57,8 @@ Public Class BrireNexTests
         db.mySQLExecuteNonQuery("INSERT INTO dbtest (fldName) VALUES ('x')")
         Assert.Equal(CLng(db.mySQLExecuteScalar("SELECT MAX(fldID) FROM dbtest")), CLng(db.mySQLExecuteScalar("SELECT LAST_INSERT_ID()")))
         db.lockTable("dbtest")
+        ' The locked session stays with db: another clsDB gets a session of its own.
+        Assert.NotEqual(db.mySQLExecuteScalar("SELECT CONNECTION_ID()"), NewDB().mySQLExecuteScalar("SELECT CONNECTION_ID()"))
         Assert.Equal(1, db.mySQLCount("dbtest", "fldName='x'"))
         Assert.Equal(1, db.myDataArray("SHOW OPEN TABLES FROM " & DbName & " WHERE `Table`='dbtest' AND In_use>0").Count)
         db.unlockTable()

@@ -12,13 +12,16 @@ Public Class clsDB
 
     Private m_Crypt As clsCrypt
 
+    Private m_blnTableLocked As Boolean
+
 #Region "clsDB Basics connection/begin/commit/rolleback/..."
     Public Sub resetConnection()
         Try
             If IsNothing(m_dbConnection) = False Then
 
-                ' Only drops the reference, so the next statement builds a new connection from
+                ' Closes and drops the connection, so the next statement builds a new one from
                 ' the current configuration.
+                m_dbConnection.Close()
                 m_dbConnection = Nothing
             End If
         Catch ex As CoreLab.MySql.MySqlException
@@ -71,6 +74,8 @@ Public Class clsDB
 
             ' The table name is inserted as given, so the caller supplies any quoting.
             strSQL = "LOCK TABLES " & strTabelle & " WRITE "
+            ' The lock belongs to the session, so the connection stays open until unlockTable.
+            m_blnTableLocked = True
             Me.mySQLExecuteNonQuery(strSQL)
         Catch ex As CoreLab.MySql.MySqlException
             m_Errorhandler.ErrorHandler(ex, Me.ComposeSqlErrorMessage(ex))
@@ -85,6 +90,7 @@ Public Class clsDB
             Dim strSQL As String
 
             strSQL = "UNLOCK TABLES "
+            m_blnTableLocked = False
             Me.mySQLExecuteNonQuery(strSQL)
         Catch ex As CoreLab.MySql.MySqlException
             m_Errorhandler.ErrorHandler(ex, Me.ComposeSqlErrorMessage(ex))
@@ -95,7 +101,7 @@ Public Class clsDB
 
     ''' <summary>
     ''' Returns the shared connection, opened. Statements run through this class close it again
-    ''' afterwards.
+    ''' afterwards, unless a table lock is held.
     ''' </summary>
     Public Function getDBConnection() As CoreLab.MySql.MySqlConnection
         Try
@@ -169,9 +175,9 @@ Public Class clsDB
         Catch ex As Exception
             m_Errorhandler.ErrorHandler(ex)
         Finally
-            ' Every statement closes the shared connection; the next call reopens it through
-            ' openConnection.
-            command.Connection.Close()
+            ' Every statement outside a table lock closes the shared connection; the next call
+            ' reopens it through openConnection.
+            If Not m_blnTableLocked Then command.Connection.Close()
         End Try
     End Function
 
@@ -185,7 +191,7 @@ Public Class clsDB
         Catch ex As Exception
             m_Errorhandler.ErrorHandler(ex)
         Finally
-            command.Connection.Close()
+            If Not m_blnTableLocked Then command.Connection.Close()
         End Try
     End Function
 

@@ -197,14 +197,14 @@ Public MustInherit Class clsDBBasis
         End If
 
         ' For retryable errors the handler waits one second and returns without reporting,
-        ' which makes the caller's loop repeat. Only once the seconds part of the time since
-        ' resetStartExecute exceeds SQLERROR_TIMEOUT is the error passed on.
+        ' which makes the caller's loop repeat. Only once the seconds since resetStartExecute
+        ' exceed SQLERROR_TIMEOUT is the error passed on.
         If blnRetry Then
             ' warte bis der Server wieder läuft
             System.Threading.Thread.Sleep(1000)
             datNowTime = Now
             tsElapsedTime = datNowTime.Subtract(m_datStartExecute)
-            If tsElapsedTime.Seconds > SQLERROR_TIMEOUT Then
+            If tsElapsedTime.TotalSeconds > SQLERROR_TIMEOUT Then
                 ' after the timeout occurres write an error
                 sErrMsg &= "Timeout nach " & CStr(SQLERROR_TIMEOUT) & "s"
                 m_Errorhandler.ErrorHandler(ex, sErrMsg, sSQL)
