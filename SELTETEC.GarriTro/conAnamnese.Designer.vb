@@ -3,7 +3,7 @@ Partial Class conAnamnese
 
 #Region " Vom Komponentendesigner generierter Code "
 
-   'Wird vom Windows Form-Designer benÅtigt.
+   'Wird vom Windows Form-Designer benötigt.
    Private components As System.ComponentModel.IContainer
 
    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -15,9 +15,9 @@ Partial Class conAnamnese
       MyBase.Dispose(disposing)
    End Sub
 
-   'Hinweis: Die folgende Prozedur ist fÅr den Windows Form-Designer erforderlich
-   'Das Bearbeiten ist mit dem Windows Form-Designer mîglich.  
-   'Das Bearbeiten mit dem Code-Editor ist nicht mîglich.
+   'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich
+   'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
+   'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
       Me.Name = "conAnamnese"
       Me.Size = New System.Drawing.Size(240, 208)

@@ -8,10 +8,10 @@ Public Class conAnamnese
       MyBase.New()
       InitializeComponent()
    End Sub
-   'prĞ«ft und speichert ein Control
+   'prüft und speichert ein Control
    Protected Overridable Sub saveControl(ByVal con As Control, ByVal intAEDLRef As Integer, ByVal intGruppe As Integer)
    End Sub
-   'prĞ«ft und stellt ein Control dar
+   'prüft und stellt ein Control dar
    Protected Overridable Sub fillControl(ByRef con As Control)
    End Sub
    ''' <summary>
@@ -34,7 +34,7 @@ Public Class conAnamnese
       End Try
    End Sub
 
-#Region "#### m√§chtige Methoden f√ºr Datenverkehr ###"
+#Region "#### mächtige Methoden für Datenverkehr ###"
 #Region "Mutter:klgebiet"
    ''' <summary>
    ''' Walks only top-level controls named "grp", and at most three nested "grp" levels beneath
@@ -50,7 +50,7 @@ Public Class conAnamnese
          Dim ctrln As Control
          Dim sname As String
          For Each grp In Me.Controls
-            'B√ñse*** aber f√ºr diese Sache sehr flexibel
+            'Böse*** aber für diese Sache sehr flexibel
             sname = grp.Name
             If sname.StartsWith("grp") Then
                For Each grpn In grp.Controls
@@ -96,7 +96,7 @@ Public Class conAnamnese
          Dim GRUPPE As Integer
          Dim sname As String
          For Each grp In Me.Controls
-            'B√ñse*** aber f√ºr diese Sache sehr flexibel
+            'Böse*** aber für diese Sache sehr flexibel
             sname = grp.Name
             If sname.StartsWith("grp") Then
                ' The outer group's Tag must convert with CInt. A non-numeric Tag aborts the save
@@ -150,7 +150,7 @@ Public Class conAnamnese
          Dim ctrln As Control
          Dim sname As String
          For Each grp In Me.Controls
-            'B√ñSE*** aber f√ºr diese Sache sehr flexibel
+            'BÖSE*** aber für diese Sache sehr flexibel
             sname = grp.Name
             If sname.StartsWith("grp") Then
                For Each grpn In grp.Controls
