@@ -409,15 +409,15 @@ Partial Public Class frmMain
             ' Recording is paused while the settings are open and is not resumed afterwards.
             pauseRecording()
 
-            Dim frmSettings As New SELTETEC.MOM.frmSettings
+            Dim mySettings As New frmSettings
 
             ' frmSettings füllen
-            frmSettings.Fill()
+            mySettings.Fill()
 
             ' frmSettings anzeigen
-            frmSettings.ShowDialog(Me)
+            mySettings.ShowDialog(Me)
 
-            frmSettings.Dispose()
+            mySettings.Dispose()
         Catch exc As Exception
 
             myErrorHandler(exc)
@@ -620,7 +620,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Function initChart()
+    Private Sub initChart()
         '
         ' Überschrift:	[frmMain - initChart]
         '	
@@ -658,7 +658,7 @@ Partial Public Class frmMain
             myErrorHandler(exc)
 
         End Try
-    End Function
+    End Sub
 
 #End Region
 
@@ -670,7 +670,7 @@ Partial Public Class frmMain
         '	
         ' Returnwert:	- 
         '
-        Dim arDaten As New ArrayList
+        Dim arDaten As ArrayList
 
         Try
 
@@ -729,12 +729,12 @@ Partial Public Class frmMain
                         ' column starts at 0.
                         dtrData(mySpalte.Index) = 0
                     Else
-                        Dim dlbDiff As Double
+                        Dim dblDiff As Double
                         ' Rate per second is the rise of the source column since the previous row
                         ' divided by the seconds between the two rows: 1500 now, 1200 two seconds
                         ' before give 300 / 2 = 150, also after a pause.
-                        dlbDiff = dtrData(mySpalte.IndexQuelle) - dtrLast(mySpalte.IndexQuelle)
-                        dtrData(mySpalte.Index) = dlbDiff / datJetzt.Subtract(m_datLetzteZeile).TotalSeconds
+                        dblDiff = dtrData(mySpalte.IndexQuelle) - dtrLast(mySpalte.IndexQuelle)
+                        dtrData(mySpalte.Index) = dblDiff / datJetzt.Subtract(m_datLetzteZeile).TotalSeconds
                     End If
                 End If
             Next

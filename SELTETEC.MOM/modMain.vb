@@ -82,7 +82,6 @@ Module modMain
             g_Crypt.CryptKey = "<CRYPT_KEY>"
             g_Crypt.blnUseHexadecimal = True
             g_Crypt.blnUseEscape = False
-            Dim arrArgs() As String = System.Environment.GetCommandLineArgs
         Catch ex As Exception
             myErrorHandler(ex)
         End Try
