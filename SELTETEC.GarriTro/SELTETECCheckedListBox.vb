@@ -27,8 +27,8 @@ Public Class SELTETECCheckedListBox
     Public Function getCheckedItems() As ArrayList
         Try
             Dim lst As New ArrayList
-            For Each itp As clsItemdata In Me.CheckedItems
-                lst.Add(itp)
+            For Each itm As clsItemdata In Me.CheckedItems
+                lst.Add(itm)
             Next
             Return lst
         Catch ex As Exception
@@ -37,15 +37,15 @@ Public Class SELTETECCheckedListBox
     End Function
     Public Function getCheckedItemsString() As String
         Try
-            Dim sCount As String = ""
-            For Each itp As clsItemdata In Me.CheckedItems
+            Dim sList As String = ""
+            For Each itm As clsItemdata In Me.CheckedItems
                 ' Each name is quoted, with embedded apostrophes doubled. Two items A and O'B give
                 ' 'A', 'O''B'.
-                sCount &= "'" & Replace(itp.Bezeichnung, "'", "''") & "', "
+                sList &= "'" & Replace(itm.Bezeichnung, "'", "''") & "', "
             Next
             ' Cuts the trailing ", ". With nothing checked the result is an empty string.
-            If sCount.Length > 0 Then sCount = sCount.Substring(0, sCount.Length - 2)
-            Return sCount
+            If sList.Length > 0 Then sList = sList.Substring(0, sList.Length - 2)
+            Return sList
 
         Catch ex As Exception
             g_ErrorHandler.ErrorHandler(ex)
@@ -106,12 +106,12 @@ Public Class SELTETECCheckedListBox
    Public Sub storeDefaults(ByVal sOption As String)
       Try
 
-            Dim ID As clsItemdata
+            Dim itm As clsItemdata
             Dim sb As New System.Text.StringBuilder
-            For Each ID In CheckedItems
+            For Each itm In CheckedItems
                 ' Gives "A;B;". Names must not contain ";", because loadDefaults splits on it. The
                 ' trailing empty part matches only an item with an empty name.
-                sb.Append(ID.Bezeichnung & ";")
+                sb.Append(itm.Bezeichnung & ";")
 
             Next
             ' An empty selection stores "", not "-", so loading it also leaves everything

@@ -1,5 +1,4 @@
 Imports System.Windows.Forms
-Imports SELTETEC.GarriTro.DataGridTextBoxColumnAuto
 Imports System.Drawing
 Imports System.Collections
 Imports System.Diagnostics

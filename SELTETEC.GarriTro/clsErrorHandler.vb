@@ -44,17 +44,17 @@ Public Class clsErrorHandler
     'additional sExtraInfo + sSql
     Public Sub ErrorHandler(ByVal ex As Exception, ByVal sExtraInfo As String, ByVal sSQL As String _
     , ByVal blnSilent As Boolean)
-        Dim m_NameValueCollection As New System.Collections.Specialized.NameValueCollection
+        Dim additionalInfo As New System.Collections.Specialized.NameValueCollection
 
         If sExtraInfo.Length > 0 Then
-            m_NameValueCollection.Add("Extra", sExtraInfo)
+            additionalInfo.Add("Extra", sExtraInfo)
         End If
 
         If sSQL.Length > 0 Then
-            m_NameValueCollection.Add("SQL Befehl", sSQL)
+            additionalInfo.Add("SQL Befehl", sSQL)
         End If
 
-        ErrorHandler(ex, m_NameValueCollection, blnSilent)
+        ErrorHandler(ex, additionalInfo, blnSilent)
     End Sub
 
     Public Sub ErrorHandler(ByVal ex As Exception, ByVal sExtraInfo As String, ByVal sSQL As String)
@@ -84,13 +84,13 @@ Public Class clsErrorHandler
     Public Sub ErrorHandler(ByVal ex As Exception _
     , ByVal additionalInfo As Collections.Specialized.NameValueCollection _
     , ByVal blnSilent As Boolean)
-        Dim m_strEntry As String
+        Dim strEntry As String
 
-        m_strEntry = getErrormessage(ex, additionalInfo)
+        strEntry = getErrormessage(ex, additionalInfo)
         VerifyValidSource()
-        WriteToLog(m_strEntry, EventLogEntryType.Error)
-        WriteToLogfile(m_strEntry)
-        SendMail(m_strEntry)
+        WriteToLog(strEntry, EventLogEntryType.Error)
+        WriteToLogfile(strEntry)
+        SendMail(strEntry)
 
         If Not blnSilent Then
             Select Case m_intLanguage

@@ -330,7 +330,6 @@ Public MustInherit Class clsSynchroHelper
     ''' </summary>
     Protected Function getPDAName() As String
 
-        Dim mCERegistry As New CERegistry
         Dim sName As String
 
         Try

@@ -16,7 +16,6 @@ Public MustInherit Class clsXML
 
         End Set
     End Property
-    Private m_strAttributeID As String
     ''' <summary>
     ''' Builds a new document on every read.
     ''' </summary>
@@ -98,18 +97,18 @@ Public MustInherit Class clsXML
         End Try
     End Sub
     Protected Function XML_GetNodeText(ByVal parent As System.Xml.XmlElement, ByVal strChildName As String, Optional ByVal blnIstZahl As Boolean = False) As String
-        Dim sing As System.Xml.XmlNode
+        Dim xmlChild As System.Xml.XmlNode
         Try
 
 
             ' strChildName is an XPath relative to parent. A missing child gives "0" for numbers
             ' and "" otherwise, and an error gives Nothing.
-            sing = parent.SelectSingleNode(strChildName)
-            If sing Is Nothing Then
+            xmlChild = parent.SelectSingleNode(strChildName)
+            If xmlChild Is Nothing Then
                 If blnIstZahl Then Return "0" Else Return ""
             End If
 
-            Return sing.InnerText
+            Return xmlChild.InnerText
         Catch ex As Exception
             g_ErrorHandler.ErrorHandler(ex)
 
