@@ -23,33 +23,33 @@ Public MustInherit Class clsDBBasis
     End Sub
 
     Protected Sub BasisOpenConnection(ByVal con As CoreLab.MySql.MySqlConnection, ByVal strSQL As String)
-        Dim blnRepeatExecute As Boolean      ' zeigt an, ob Execute wiederholt werden muss
+        Dim blnExecuted As Boolean      ' zeigt an, ob Execute gelungen ist
 
-        blnRepeatExecute = True
+        blnExecuted = True
 
         ' reset the start Execute Time
         resetStartExecute()
 
         ' The start time is reset before the loop, so the timeout counts from the first
         ' attempt, not from each retry. The loop ends only when the call succeeds: the flag is
-        ' True after success despite its name, and each caught error sets it False and repeats
-        ' the call. The loop ends on a failure only if the error handler throws.
+        ' True after success, and each caught error sets it False and repeats the call. The
+        ' loop ends on a failure only if the error handler throws.
         Do
             Try
                 con.Open()
-                blnRepeatExecute = True
+                blnExecuted = True
             Catch ex As Exception
                 basisErrorHandler(ex, strSQL, con)
-                blnRepeatExecute = False
+                blnExecuted = False
             End Try
-        Loop Until blnRepeatExecute
+        Loop Until blnExecuted
     End Sub
 
     Protected Function BasisExecuteNonQuery(ByVal cmd As MySqlCommand) As Integer
-        Dim blnRepeatExecute As Boolean
+        Dim blnExecuted As Boolean
         Dim intResult As Integer
 
-        blnRepeatExecute = True
+        blnExecuted = True
 
         ' reset the start Execute Time
         resetStartExecute()
@@ -58,21 +58,21 @@ Public MustInherit Class clsDBBasis
         Do
             Try
                 intResult = cmd.ExecuteNonQuery
-                blnRepeatExecute = True
+                blnExecuted = True
             Catch ex As Exception
                 basisErrorHandler(ex, cmd.CommandText)
-                blnRepeatExecute = False
+                blnExecuted = False
             End Try
-        Loop Until blnRepeatExecute
+        Loop Until blnExecuted
 
         Return intResult
     End Function
 
     Protected Function BasisExecuteScalar(ByVal cmd As MySqlCommand) As Object
-        Dim blnRepeatExecute As Boolean
+        Dim blnExecuted As Boolean
         Dim objResult As Object
 
-        blnRepeatExecute = True
+        blnExecuted = True
 
         ' reset the start Execute Time
         resetStartExecute()
@@ -80,21 +80,21 @@ Public MustInherit Class clsDBBasis
         Do
             Try
                 objResult = cmd.ExecuteScalar
-                blnRepeatExecute = True
+                blnExecuted = True
             Catch ex As Exception
                 basisErrorHandler(ex, cmd.CommandText)
-                blnRepeatExecute = False
+                blnExecuted = False
             End Try
-        Loop Until blnRepeatExecute
+        Loop Until blnExecuted
 
         Return objResult
     End Function
 
     Protected Function BasisExecuteReader(ByVal cmd As MySqlCommand) As MySqlDataReader
-        Dim blnRepeatExecute As Boolean
+        Dim blnExecuted As Boolean
         Dim mdrResult As MySqlDataReader
 
-        blnRepeatExecute = True
+        blnExecuted = True
 
         ' reset the start Execute Time
         resetStartExecute()
@@ -102,20 +102,20 @@ Public MustInherit Class clsDBBasis
         Do
             Try
                 mdrResult = cmd.ExecuteReader
-                blnRepeatExecute = True
+                blnExecuted = True
             Catch ex As Exception
                 basisErrorHandler(ex, cmd.CommandText)
-                blnRepeatExecute = False
+                blnExecuted = False
             End Try
-        Loop Until blnRepeatExecute
+        Loop Until blnExecuted
 
         Return mdrResult
     End Function
 
     Protected Sub BasisAdapterFill(ByVal adp As MySqlDataAdapter, ByVal dt As DataTable)
-        Dim blnRepeatExecute As Boolean
+        Dim blnExecuted As Boolean
 
-        blnRepeatExecute = True
+        blnExecuted = True
 
         ' reset the start Execute Time
         resetStartExecute()
@@ -123,12 +123,12 @@ Public MustInherit Class clsDBBasis
         Do
             Try
                 adp.Fill(dt)
-                blnRepeatExecute = True
+                blnExecuted = True
             Catch ex As Exception
                 basisErrorHandler(ex, adp.SelectCommand.CommandText)
-                blnRepeatExecute = False
+                blnExecuted = False
             End Try
-        Loop Until blnRepeatExecute
+        Loop Until blnExecuted
     End Sub
 
     ' @e: MySqlException
